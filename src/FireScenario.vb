@@ -274,7 +274,7 @@ Public Class FireScenario
 		' here, unlike in CalculateAreaFromVolume.
 		Dim result As Double = _
 			Math.Min( _
-				RootFinder.solve(fractionToLevelModel, levelGuess, low, high, 0.0, Nothing, 0.000001), _
+				RootFinder.FindRoot(fractionToLevelModel, levelGuess, low, high, 0.0, Nothing, 0.000001), _
 				tangentLevel)
 
 		Return result
@@ -964,7 +964,7 @@ Public Class FireScenario
 		Try
 			' The search starts from currentLevel and is bracketed by the head depths below
 			' and above the tangents.
-			calcLevel = RootFinder.solve(volumeToLevelModel, currentLevel, lowestTangentLevel, highestTangentLevel, 0.0, Nothing, 0.000001)
+			calcLevel = RootFinder.FindRoot(volumeToLevelModel, currentLevel, lowestTangentLevel, highestTangentLevel, 0.0, Nothing, 0.000001)
 		Catch ex As RootFinder.RootFailedException
 			Dim root_exception As RootFinder.RootFailedException = ex
 

@@ -203,19 +203,19 @@ Public Class TankVent
             ' latitude that matches no case leaves c and d at 0, so both thermal flows become
             ' zero.
             If latitude = LatitudeEnum.LessThan42 Then
-                If relVapPress = RelVapPressEnum.LessThanHexane Then
+                If relVapPress = RelVapPressEnum.SimilarToHexane Then
                     If TKInitialTemp < 25 Then c = 4 Else c = 6.5
                 ElseIf relVapPress = RelVapPressEnum.MoreThanHexane_orUnknown Then
                     If TKInitialTemp < 25 Then c = 6.5 Else c = 6.5
                 End If
             ElseIf latitude = LatitudeEnum.Between42and58 Then
-                If relVapPress = RelVapPressEnum.LessThanHexane Then
+                If relVapPress = RelVapPressEnum.SimilarToHexane Then
                     If TKInitialTemp < 25 Then c = 3 Else c = 5
                 ElseIf relVapPress = RelVapPressEnum.MoreThanHexane_orUnknown Then
                     If TKInitialTemp < 25 Then c = 5 Else c = 5
                 End If
             ElseIf latitude = LatitudeEnum.GreaterThan58 Then
-                If relVapPress = RelVapPressEnum.LessThanHexane Then
+                If relVapPress = RelVapPressEnum.SimilarToHexane Then
                     If TKInitialTemp < 25 Then c = 2.5 Else c = 4
                 ElseIf relVapPress = RelVapPressEnum.MoreThanHexane_orUnknown Then
                     If TKInitialTemp < 25 Then c = 4 Else c = 4
