@@ -445,9 +445,6 @@ Public Class Mixed_Relief
                 iniCritP = iniCritP - iniDeltaCritP  'Assume that iniCritP is still at the same value as the start of the loop.
                 ' Each sign change narrows the step: 0.001, then 0.0001, then 0.00001.
                 iniDeltaCritP = iniDeltaCritP / 10
-            Else
-                'Take another forward step.
-                iniCritP = iniCritP + iniDeltaCritP  'Assume that iniCritP was unchanged.  We add a step.
             End If
             stopValue = stopValue + 1  'This is to keep if from getting stuck in a loop.
             If stopValue > 100000 Then  'If you can't calculate the answer, quit out.
@@ -508,8 +505,6 @@ Public Class Mixed_Relief
             If result_subtr_1_minus_Eta_v_div_Eta_v * stepResult_subtr_1_minus_Eta_v_div_Eta_v < 0 Then
                 Eta_v = Eta_v - traceVal
                 traceVal = traceVal / 10
-            Else
-                Eta_v = Eta_v + traceVal
             End If  'stepResult_subtr_1_minus_Eta_v_div_Eta_v comparison
 
             stopValue = stopValue + 1
