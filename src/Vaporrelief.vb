@@ -214,8 +214,8 @@ Public Class VaporRelief
         If 0.1406 / returnVar / 0.975 * ((WallTemp - RelievingTemp) ^ 1.25 / (RelievingTemp ^ 0.6506)) >= 0.01 Then
             RelievingFlow = 0.1406 * ((MolWeight * UpstrPress) ^ 0.5) * (ExposedArea * (WallTemp - RelievingTemp) ^ 1.25 / (RelievingTemp ^ 1.1506))
         Else
-            ' Below the threshold, the flow is based on f1 = 0.01.
-            RelievingFlow = 0.01 * returnVar * ExposedArea * Math.Sqrt(MolWeight * UpstrPress / RelievingTemp)
+            ' Below the threshold, the flow is based on f1 = 0.01, with the same Kd of 0.975.
+            RelievingFlow = 0.01 * returnVar * 0.975 * ExposedArea * Math.Sqrt(MolWeight * UpstrPress / RelievingTemp)
         End If
 
         Return tempStatus

@@ -21,4 +21,24 @@ Public Class VaporReliefTests
         Assert.Equal({"3", "150", "4", "150"}, {selection.ValveInSize, selection.ValveInRating, selection.ValveOutSize, selection.ValveOutRating})
     End Sub
 
+    ' Gas-filled vessel in a fire (Tw 1560 °R, A' 100 ft², M 29, P1 124.7 psia, k 1.4). Above the F' floor the load is
+    ' 0.1406·√(M·P1)·A'·(Tw − T1)^1.25 / T1^1.1506 = 639.48 lb/h at 1069 °R; at 1070 °R F' falls below 0.01 and the load is
+    ' 0.01·C·Kd·A'·√(M·P1/T1) = 638.22 lb/h with Kd 0.975, which sized back needs 0.01·A'/√P1 = 0.08955 in².
+    <Fact>
+    Public Sub GasFilledVesselFireLoadKeepsKdBelowTheFloor()
+        Dim above, below As Double, msg As String = Nothing
+        Assert.Equal(CalculationStatusEnum.CalculationOK, VaporRelief.CalculateReliefUnwettedFire(above, 1069, 124.7, 0, 1560, 100, 29, 1.4, msg))
+        Assert.Equal(CalculationStatusEnum.CalculationOK, VaporRelief.CalculateReliefUnwettedFire(below, 1070, 124.7, 0, 1560, 100, 29, 1.4, msg))
+        Assert.Equal(639.48, above, 0.01)
+        Assert.Equal(638.22, below, 0.01)
+
+        Dim area, coeffC, relievingTemp As Double, critical As Boolean, kb = 1.0
+        ' Operating at the set pressure, 114.7 psia, so that T1 = P1/P·T = 1070 °R.
+        Assert.Equal(CalculationStatusEnum.CalculationOK, VaporRelief.CalculateOrificeUnwettedFire(area, critical, coeffC, relievingTemp, kb, 0.975, True,
+                                                                                                     114.7, 10, 14.7, 114.7, 1070 * 114.7 / 124.7, 1560, 100, 1.4, 29, msg))
+        Assert.Equal(1070, relievingTemp, 0.000001)
+        Assert.Equal(0.08955, area, 0.00001)
+        Assert.Equal(area, VaporRelief.CriticalFlowSizing(below, coeffC, 0.975, 124.7, 1, 1, 1070, 1, 29), 0.000001)
+    End Sub
+
 End Class
