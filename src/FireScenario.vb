@@ -1118,12 +1118,9 @@ Public Class FireScenario
 				Return Double.NaN
 			Else
 				''----------The following equations are taken from the "LLL_Angle_Calculations_Ver_1-3.xls" spreadsheet, sheet entitled "Top-Top_Heads&Top_Shell."
-				Volume = 0.25 * (Diam ^ 2) * 3.141592653589793 * LL + 4.1887902047863905 * (Diam / 2) ^ 3 * 0.5
-				''----------Note that when LL goes above the cylinder's height the actual formula calculates a 
-				''          negative value.  Although the negative value yields the true volume of the vessel,
-				''          it does not indicate that, at this point, the actual volume is greater than the total
-				''          volume of the cylinder.  Therefore, it is necessary to add the total volume of the cylinder
-				''          to the negative volume to lead to the true volume of the liquid.
+				Volume = 0.25 * (Diam ^ 2) * 3.141592653589793 * Min(LL, Height) + 4.1887902047863905 * (Diam / 2) ^ 3 * 0.5
+				''----------The cylinder stops at the top tangent. When LL goes above it, the filled part of
+				''          the top hemisphere (the half-sphere less its empty cap) is added.
 				If LL > Height Then
 					' LL2 is the empty height of the top hemisphere. The cap π·LL2²(1.5D −
 					' LL2)/3 is subtracted from the half-sphere volume.
