@@ -41,4 +41,20 @@ Public Class VaporReliefTests
         Assert.Equal(area, VaporRelief.CriticalFlowSizing(below, coeffC, 0.975, 124.7, 1, 1, 1070, 1, 29), 0.000001)
     End Sub
 
+    ' Noise 60 ft from 36000 lb/h of air (560 °R, k 1.4, M 29) relieving at 124.7 psia into 14.7 psia: the pressure ratio
+    ' 8.48 gives L30 = 2.1716·ln(8.48) + 51.914; the sound power is ½·ṁ·a² with a = 223·√(kT/M) ft/s, in watts;
+    ' L = L30 + 10·log10(power) − 20·log10(60/30) = 105.06 dB. No flow, no noise.
+    <Fact>
+    Public Sub NoiseOfTheDischarge()
+        Assert.Equal(105.058, VaporRelief.CalculateNoise(60, 36000, 560, 1.4, 29, 114.7, 10, 14.7, 14.7), 0.001)
+        Assert.Equal(0, VaporRelief.CalculateNoise(60, 0, 560, 1.4, 29, 114.7, 10, 14.7, 14.7))
+    End Sub
+
+    <Fact>
+    Public Sub ReliefLoadIsHeatInputOverLatentHeat()
+        Dim flow As Double, msg As String = Nothing
+        Assert.Equal(CalculationStatusEnum.CalculationOK, VaporRelief.CalculateReliefMolMassVap(flow, 1000000, 200, msg))
+        Assert.Equal(5000, flow)
+    End Sub
+
 End Class
