@@ -29,4 +29,70 @@ Public Class FireScenarioTests
         Assert.InRange(reliefVf, 0.0, 1.0)
     End Sub
 
+    ' Vertical vessel with a 2:1 bottom head, D 2 m, liquid 4 m above the bottom tangent, 1 m up, flames to 7.6 m: wetted
+    ' A = π·D·4 + 1.084·D² = 29.469 m²; API 521 with drainage Q = 21000·F·(A·10.7639)^0.82 = 2.3622e6 BTU/h = 2.4922e6 kJ/h,
+    ' and with 300 kJ/kg latent heat 8307.4 kg/h. A latent heat of 0 with a wetted area is refused.
+    <Fact>
+    Public Sub WettedVesselAreaHeatInputAndReliefLoad()
+        Dim heat, flow, area As Double, msg As String = Nothing
+        Dim status = FireScenario.VesselCalculations(heat, flow, area, VesselTypeEnum.Vertical_BotHead, True, True, True, False, 1, 7.6, 6, 1, 4, 2, 0, 300, 1,
+                                                     FIREHeadTypeEnum.Ellipsoidal, 0.82, msg)
+        Assert.Equal(CalculationStatusEnum.CalculationOK, status)
+        Assert.Equal(29.4687, area, 0.0001)
+        Assert.Equal(2492220, heat, 1.0)
+        Assert.Equal(8307.4, flow, 0.1)
+
+        status = FireScenario.VesselCalculations(heat, flow, area, VesselTypeEnum.Vertical_BotHead, True, True, True, False, 1, 7.6, 6, 1, 4, 2, 0, 0, 1,
+                                                 FIREHeadTypeEnum.Ellipsoidal, 0.82, msg)
+        Assert.Equal(CalculationStatusEnum.CalculationError, status)
+        Assert.Equal("Enter the latent heat of the fluid (vessel 1)!", msg)
+    End Sub
+
+    ' A horizontal vessel (D 2 m, 6 m long, hemispherical heads) half full wets half its shell and half its heads:
+    ' π·D·L/2 + π·D·(D/2) = 25.133 m². A sphere of D 4 m filled to 3 m wets the band π·D·h = 37.699 m².
+    <Fact>
+    Public Sub FireAreaOfHorizontalVesselAndSphere()
+        Dim area As Double, msg As String = Nothing
+        FireScenario.Calculate_Fire_Area(area, VesselTypeEnum.Horizontal, True, False, 1, 7.6, 6, 0, 1, 2, 0, FIREHeadTypeEnum.Hemispherical, FireAreaStandard.Api521, msg)
+        Assert.Equal(25.1327, area, 0.0001)
+        FireScenario.Calculate_Fire_Area(area, VesselTypeEnum.Sphere, True, False, 1, 10, 4, 0, 3, 4, 0, FIREHeadTypeEnum.Flat, FireAreaStandard.Api521, msg)
+        Assert.Equal(37.6991, area, 0.0001)
+    End Sub
+
+    ' Insulated: F = k·(1660 − T)/(21000·t) = 0.5·1360/(21000·2) = 0.016190, Q = 21000·F·(10 m²·10.7639)^0.82 = 15765 BTU/h.
+    ' Insulation so thin that F exceeds 1 is refused and F falls back to 1.
+    <Fact>
+    Public Sub HeatInputWithCalculatedF()
+        Dim heat, f As Double, msg As String = Nothing
+        Assert.Equal(CalculationStatusEnum.CalculationOK, FireScenario.FireHeatInput(heat, True, True, f, 0.5, 2, 300, 10, 1, 0.82, msg))
+        Assert.Equal(0.01619, f, 0.00001)
+        Assert.Equal(15765.0, heat, 0.1)
+
+        Assert.Equal(CalculationStatusEnum.CalculationError, FireScenario.FireHeatInput(heat, True, True, f, 0.5, 0.0001, 300, 10, 1, 0.82, msg))
+        Assert.Equal(1, f)
+        Assert.Equal("The calculated F factor is outside 0 to 1; F = 1 is used (vessel 1).", msg)
+    End Sub
+
+    ' Vertical vessel D 2 m, 6 m, 2:1 heads, liquid to 5 m (void fraction 1 − (5π + π/3)/(6π + π/3) = 0.1579), vapour 10 kg/m³,
+    ' liquid 800 kg/m³, 20 dyn/cm, churn-turbulent with total boiling, C0 1. At 36000 kg/h: j = 10/10/π = 0.3183 m/s,
+    ' U∞ = 1.53·(σ·g·Δρ)^¼/√ρl = 0.19085 m/s, ψ = 1.6679; entrainment onset 0.2849·√(A·ψ·√(ρv/ρl))/H = 0.03634 and swell
+    ' ψ/(2 + ψ) = 0.45472 give an onset void fraction 0.4745 above 0.1579: two-phase, with a surface void 2α/(1 + α) = 0.2727
+    ' and a vapour mass fraction 0.0046656. At 360 kg/h the onset falls to 0.0119 and the flow stays single-phase.
+    <Fact>
+    Public Sub TwoPhaseOnsetInAFire()
+        Dim jg, uInf, swellLevel, entrainLevel, onsetLevel, initialX, finalX As Double, twoPhase As Boolean, msg As String = Nothing
+        FireScenario.CalculateDisengagement(jg, uInf, swellLevel, entrainLevel, onsetLevel, twoPhase, initialX, finalX, VesselTypeEnum.Vertical_BotHead,
+                                            FIREHeadTypeEnum.Ellipsoidal, 2, 6, 5, 36000, 10, 800, 20, DisengagementRegime.ChurnTurbulent,
+                                            DisengagementVesselFlowModel.TotalBoiling, 1, msg)
+        Assert.Equal(0.31831, jg, 0.00001)
+        Assert.Equal(0.19085, uInf, 0.00001)
+        Assert.True(twoPhase)
+        Assert.Equal(0.0046656, initialX, 0.0000001)
+
+        FireScenario.CalculateDisengagement(jg, uInf, swellLevel, entrainLevel, onsetLevel, twoPhase, initialX, finalX, VesselTypeEnum.Vertical_BotHead,
+                                            FIREHeadTypeEnum.Ellipsoidal, 2, 6, 5, 360, 10, 800, 20, DisengagementRegime.ChurnTurbulent,
+                                            DisengagementVesselFlowModel.TotalBoiling, 1, msg)
+        Assert.False(twoPhase)
+    End Sub
+
 End Class
