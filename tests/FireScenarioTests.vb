@@ -95,4 +95,15 @@ Public Class FireScenarioTests
         Assert.False(twoPhase)
     End Sub
 
+    ' 5π + π/3 m³ in the vertical vessel (D 2 m, 6 m, 2:1 heads) stands 5 m above the bottom tangent and wets π·D·5 + 1.084·D².
+    <Fact>
+    Public Sub FireAreaFromLiquidVolume()
+        Dim area, level As Double
+        Dim result = FireScenario.CalculateAreaFromVolume(area, level, 5 * Math.PI + Math.PI / 3, VesselTypeEnum.Vertical_BotHead, FIREHeadTypeEnum.Ellipsoidal,
+                                                          1, 10, 6, 2, 0, 3, False, 0)
+        Assert.Equal(CalculationStatusEnum.CalculationOK, result.Item1)
+        Assert.Equal(5, level, 0.00001)
+        Assert.Equal(35.7519, area, 0.0001)
+    End Sub
+
 End Class

@@ -57,4 +57,27 @@ Public Class VaporReliefTests
         Assert.Equal(5000, flow)
     End Sub
 
+    ' The example's case against 100 psia back pressure, above the 65.88 psia critical pressure: subcritical,
+    ' F2 = √(k/(k−1)·r^(2/k)·(1 − r^((k−1)/k))/(1 − r)) = 0.88764 at r = 100/124.7, A = W/(735·F2·Kd)·√(Z·T/(M·P1·(P1 − P2))) = 2.4895 in².
+    ' A back pressure above the relieving pressure is refused. A gas at 600 °R and 100 psia relieving at 124.7 psia is at 748.2 °R.
+    <Fact>
+    Public Sub SubcriticalFlowAndReliefTemperature()
+        Dim area, criticPress, coeffC As Double, isCritical As Boolean, kb = 1.0, msg As String = Nothing
+        Dim status = VaporRelief.CalculateOrificeSize(area, isCritical, criticPress, coeffC, 20000, 560, ValveTypeEnum.Conventional, kb, 1, 0.975,
+                                                      False, 114.7, 10, 14.7, 100, 15, 1.4, 1, 29, msg)
+        Assert.Equal(CalculationStatusEnum.CalculationOK, status)
+        Assert.False(isCritical)
+        Assert.Equal(65.877, criticPress, 0.001)
+        Assert.Equal(2.4895, area, 0.0001)
+
+        status = VaporRelief.CalculateOrificeSize(area, isCritical, criticPress, coeffC, 20000, 560, ValveTypeEnum.Conventional, kb, 1, 0.975,
+                                                  False, 114.7, 10, 14.7, 130, 15, 1.4, 1, 29, msg)
+        Assert.Equal(CalculationStatusEnum.CalculationError, status)
+        Assert.Equal("The total back pressure is at or above the relieving pressure.", msg)
+
+        Dim relievingTemp, upstream As Double
+        Assert.Equal(CalculationStatusEnum.CalculationOK, VaporRelief.CalculateReliefTemperatureVapor(relievingTemp, upstream, 100, 600, 1560, 114.7, 10, 14.7, msg))
+        Assert.Equal(748.2, relievingTemp, 0.000001)
+    End Sub
+
 End Class
