@@ -45,30 +45,31 @@ Public Class MixedReliefTests
     <Fact>
     Public Sub SubcooledInletFlashingAtTheThroat()
         Dim area, flux, criticPress, upstream, omegaS, eta As Double, critical As Boolean, kb = 1.0, msg As String = Nothing
-        Dim rho9 = 0.8 * 62.428 / (1 + 2 / 9)
-        Dim status = Mixed_Relief.CalculateOrificeSize_2(area, flux, criticPress, upstream, omegaS, eta, critical, 100000, 560, ValveTypeEnum.Conventional, kb, 1, 0.65,
-                                                         False, 114.7, 10, 14.7, 14.7, 15, 0.8, 2, 0, 0, 0, 50, 0, rho9, msg)
+        Dim size = Function(saturationPress As Double) Mixed_Relief.CalculateOrificeSize_2(area, flux, criticPress, upstream, omegaS, eta, critical, 100000, 560,
+            ValveTypeEnum.Conventional, kb, 1, 0.65, False, 114.7, 10, 14.7, 14.7, 15, 0.8, 2, 0, 0, 0, saturationPress, 0, 0.8 * 62.428 / (1 + 2 / 9), msg)
+        Dim status = size(50)
         Assert.Equal(CalculationStatusEnum.CalculationOK, status)
         Assert.True(critical)
         Assert.Equal(5881.95, flux, 0.01)
         Assert.Equal(1.0495, area, 0.0001)
 
-        status = Mixed_Relief.CalculateOrificeSize_2(area, flux, criticPress, upstream, omegaS, eta, critical, 100000, 560, ValveTypeEnum.Conventional, kb, 1, 0.65,
-                                                     False, 114.7, 10, 14.7, 14.7, 15, 0.8, 2, 0, 0, 0, 130, 0, rho9, msg)
+        status = size(130)
         Assert.Equal(CalculationStatusEnum.CalculationError, status)
         Assert.Equal("The saturation pressure is above the relieving pressure.", msg)
     End Sub
 
     ' Vapour with non-condensable gas: α0 = xo·v_vgo/vo = 0.4, ω = α0/k + 0.185·(1 − α0)·ρlo·cp·T·Pvo·(Δv/hvl)² = 14.81 and the
     ' gas part ω_g = α0/k = 0.3077. Eq. 15 gives η_vc 0.8758 and η_gc 0.4512, so with Y_go 0.5 the critical pressure is
-    ' 82.7 psia (the march stops within 1 %) and the flow chokes: G = 68.09·√(P0/vo·(Y·η_gc²·k/α0 + (1 − Y)·η_vc²/ω)) = 642.2, A = 0.04·W/(Kd·G) = 1.4654 in².
+    ' 82.7 psia (the march stops within 1 %) and the flow chokes:
+    ' G = 68.09·√(P0/vo·(Y·η_gc²·k/α0 + (1 − Y)·η_vc²/ω)) = 642.2, A = 0.04·W/(Kd·G) = 1.4654 in².
     ' A gas fraction Y_go of 0 is refused.
     <Fact>
     Public Sub GasAndVapourInletChokes()
         Dim area, flux, criticPress, upstream, omega, eta, etaV, etaG, etaVc, etaGc As Double, critical As Boolean, kb = 1.0, msg As String = Nothing
-        Dim status = Mixed_Relief.CalculateOrificeSize_3(area, flux, criticPress, upstream, omega, eta, etaV, etaG, etaVc, etaGc, critical, 20000, 600,
-                                                         ValveTypeEnum.Conventional, kb, 1, 0.85, False, 114.7, 15, 10, 14.7, 14.7, 1.3, 1, 0.1, 2, 0, 0.5, 0.5,
-                                                         0.02, 2, 0, 0.5, 50, 150, msg)
+        Dim size = Function(backPress As Double, gasFraction As Double) Mixed_Relief.CalculateOrificeSize_3(area, flux, criticPress, upstream, omega, eta, etaV,
+            etaG, etaVc, etaGc, critical, 20000, 600, ValveTypeEnum.Conventional, kb, 1, 0.85, False, 114.7, 15, 10, 14.7, backPress, 1.3, 1, 0.1, 2, 0, 0.5,
+            gasFraction, 0.02, 2, 0, 0.5, 50, 150, msg)
+        Dim status = size(14.7, 0.5)
         Assert.Equal(CalculationStatusEnum.CalculationOK, status)
         Assert.True(critical)
         Assert.Equal(14.8132, omega, 0.0001)
@@ -77,17 +78,13 @@ Public Class MixedReliefTests
 
         ' At 100 psia back pressure the flow is subcritical: Eq. 60 splits η_b = 0.8019 into η_v 0.9872 and η_g 0.6166, and
         ' G = √(Y·G_g² + (1 − Y)·G_v²) with each G from Eq. 18 gives 590.6, A = 1.5935 in².
-        status = Mixed_Relief.CalculateOrificeSize_3(area, flux, criticPress, upstream, omega, eta, etaV, etaG, etaVc, etaGc, critical, 20000, 600,
-                                                     ValveTypeEnum.Conventional, kb, 1, 0.85, False, 114.7, 15, 10, 14.7, 100, 1.3, 1, 0.1, 2, 0, 0.5, 0.5,
-                                                     0.02, 2, 0, 0.5, 50, 150, msg)
+        status = size(100, 0.5)
         Assert.Equal(CalculationStatusEnum.CalculationOK, status)
         Assert.False(critical)
         Assert.Equal(0.9872, etaV, 0.005)
         Assert.Equal(1.5935, area, 0.016)
 
-        status = Mixed_Relief.CalculateOrificeSize_3(area, flux, criticPress, upstream, omega, eta, etaV, etaG, etaVc, etaGc, critical, 20000, 600,
-                                                     ValveTypeEnum.Conventional, kb, 1, 0.85, False, 114.7, 15, 10, 14.7, 14.7, 1.3, 1, 0.1, 2, 0, 0.5, 0,
-                                                     0.02, 2, 0, 0.5, 50, 150, msg)
+        status = size(14.7, 0)
         Assert.Equal(CalculationStatusEnum.CalculationError, status)
         Assert.Equal("The gas mass fraction must be above 0 and at most 1.", msg)
     End Sub
