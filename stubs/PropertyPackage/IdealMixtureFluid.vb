@@ -158,13 +158,17 @@ Public Class IdealMixtureFluid
     End Function
 
     Public Function IsentropicFlash(pout As Double) As Boolean Implements IPPPFluid.IsentropicFlash
-        Dim s = Molar(True, T, P, z), feed = z
-        Return SetState(Bisect(Function(tK) Molar(True, tK, pout, feed), TLow, THigh, s), pout)
+        Return FlashToEntropy(pout, Molar(True, T, P, z))
     End Function
 
+    ''' <summary>Takes the entropy of the current state to pout with the stored fire composition.</summary>
     Public Function IsentropicFlashFire(pout As Double) As Boolean Implements IPPPFluid.IsentropicFlashFire
         Dim s = Molar(True, T, P, z)
         z = CType(fire.Clone(), Double())
+        Return FlashToEntropy(pout, s)
+    End Function
+
+    Private Function FlashToEntropy(pout As Double, s As Double) As Boolean
         Dim feed = z
         Return SetState(Bisect(Function(tK) Molar(True, tK, pout, feed), TLow, THigh, s), pout)
     End Function
