@@ -59,11 +59,16 @@ Public Class IdealMixtureFluid
             vap = CType(feed.Clone(), Double())
             liq = {feed(0) / kv(0) / sumZoverK, feed(1) / kv(1) / sumZoverK}
         Else
-            vf = Bisect(Function(b) -(feed(0) * (kv(0) - 1) / (1 + b * (kv(0) - 1)) + feed(1) * (kv(1) - 1) / (1 + b * (kv(1) - 1))), 0, 1, 0)
+            vf = Bisect(Function(b) -RachfordRice(feed, kv, b), 0, 1, 0)
             liq = {feed(0) / (1 + vf * (kv(0) - 1)), feed(1) / (1 + vf * (kv(1) - 1))}
             vap = {liq(0) * kv(0), liq(1) * kv(1)}
         End If
     End Sub
+
+    ' Σ z(K − 1)/(1 + vf(K − 1)): zero where the feed splits at vapour fraction vf; it falls as vf rises and rises with K.
+    Private Shared Function RachfordRice(feed As Double(), kv As Double(), vf As Double) As Double
+        Return feed(0) * (kv(0) - 1) / (1 + vf * (kv(0) - 1)) + feed(1) * (kv(1) - 1) / (1 + vf * (kv(1) - 1))
+    End Function
 
     ''' <summary>Root of an increasing function f(v) = target on [low, high]; NaN when the target lies outside.</summary>
     Private Shared Function Bisect(f As Func(Of Double, Double), low As Double, high As Double, target As Double) As Double
@@ -141,9 +146,7 @@ Public Class IdealMixtureFluid
     Public Function PVFlash(pkPa As Double, vf As Double) As Boolean Implements IPPPFluid.PVFlash
         If Not (vf >= 0 AndAlso vf <= 1 AndAlso pkPa > 0) Then Return SetState(Double.NaN, pkPa)
         Dim feed = z
-        ' Σ z(K − 1)/(1 + vf(K − 1)) rises with temperature and is zero where the vapour fraction is vf.
-        Return SetState(Bisect(Function(tK) feed(0) * (K(0, tK, pkPa) - 1) / (1 + vf * (K(0, tK, pkPa) - 1)) +
-                                             feed(1) * (K(1, tK, pkPa) - 1) / (1 + vf * (K(1, tK, pkPa) - 1)), TLow, THigh, 0), pkPa)
+        Return SetState(Bisect(Function(tK) RachfordRice(feed, {K(0, tK, pkPa), K(1, tK, pkPa)}, vf), TLow, THigh, 0), pkPa)
     End Function
 
     ''' <summary>Flashes the current liquid alone: it becomes the overall composition.</summary>
