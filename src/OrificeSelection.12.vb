@@ -59,9 +59,9 @@ Partial Public Class OrificeSelection
                 ' set pressure or back pressure is looked at.
                 If (DesTemp >= -20) And (DesTemp <= 100) Then
 
-                    ' In this lowest carbon-steel temperature band, set-pressure edges are written
-                    ' as < and >=, while every other band uses <= and >. So exactly 285 selects
-                    ' the 300# class here (Valve1Bypass). In the 100 to 450 F band, 185 still
+                    ' In this lowest carbon-steel temperature band, set-pressure edges below the
+                    ' top are written as < and >=, while every other band uses <= and >. So
+                    ' exactly 285 selects the 300# class here (Valve1Bypass). In the 100 to 450 F band, 185 still
                     ' selects 150# and only 185.01 moves up.
                     If SetPress < 285.0 Then
                         If ValveType = "Conventional" Then
@@ -106,7 +106,7 @@ Partial Public Class OrificeSelection
                         Else
                             GoTo Unrec
                         End If
-                    ElseIf (SetPress >= 525.0) And (SetPress < 1000.0) Then
+                    ElseIf (SetPress >= 525.0) And (SetPress <= 1000.0) Then
                         If ValveType = "Conventional" Then
                             If TotBackPress <= 285.0 Then
                                 GoTo Valve2Bypass
@@ -127,9 +127,9 @@ Partial Public Class OrificeSelection
                     Else
                         'pressure too high
                         mErrorMessage = My.Resources.ResourceManager.GetString("SetPTooHigh")
-                        ' Because the top band in this temperature range is SetPress < 1000,
-                        ' exactly 1000 psig is rejected here. The 100 to 450 F band just below
-                        ' accepts 1000 with <= 1000.
+                        ' The top band in this temperature range is SetPress <= 1000, so only
+                        ' set pressures above 1000 psig are rejected here, as in the 100 to 450 F
+                        ' band just below.
                         GoTo ErrHandler
                     End If
 
@@ -945,8 +945,8 @@ Partial Public Class OrificeSelection
                             mErrorMessage = My.Resources.ResourceManager.GetString("BPHigh")
                             GoTo ErrHandler
                         End If
-                    ElseIf (SetPress >= 2220.0) And (SetPress < 3705.0) Then
-                        ' This branch is reached only for 3080 <= SetPress < 3705, because the
+                    ElseIf (SetPress >= 2220.0) And (SetPress <= 3705.0) Then
+                        ' This branch is reached only for 3080 <= SetPress <= 3705, because the
                         ' branch above already takes every value from 2220 up to 3080. Only this
                         ' band allows back pressure up to 1480 and selects Valve7Bypass, with a
                         ' 1500# inlet and 600# outlet.
