@@ -21,8 +21,9 @@ Partial Public Class OrificeSelection
                 'begin 4st column 'CS (-20 to 100)' in FE7523 for conventional valves
                 If DesTemp >= -20 And DesTemp <= 100 Then
                     ' In this column only, band edges include the lower value. A set pressure
-                    ' below 285 goes to band 1, exactly 285 goes to band 2, and exactly 1500 is
-                    ' rejected as too high. Other columns include the upper value instead. No
+                    ' below 285 goes to band 1 and exactly 285 goes to band 2. The top band
+                    ' includes 1500, as in the other columns. Other columns include the upper
+                    ' value at every edge instead. No
                     ' column has a lower bound, so zero or a negative set pressure selects band 1.
                     ' A NaN set pressure fails every test and ends with SetPTooHigh.
                     If SetPress < 285 Then
@@ -73,7 +74,7 @@ Partial Public Class OrificeSelection
                             GoTo UnRecognized
                         End If
                         GoTo Orifice_L_3
-                    ElseIf SetPress >= 1000 And SetPress < 1500 Then
+                    ElseIf SetPress >= 1000 And SetPress <= 1500 Then
                         If ValveType = "Conventional" Then
                             If TotBackPress > 285 Then
                                 mErrorMessage = My.Resources.BPHigh
@@ -916,7 +917,7 @@ Partial Public Class OrificeSelection
                     ' Pilot Operated valves have one back-pressure limit per band, with no split
                     ' by subtype. The limit rises in bands 4 and 5, for carbon steel from 285 to
                     ' 740. Like the matching conventional column, this column's band edges include
-                    ' the lower value.
+                    ' the lower value, and its top band includes 3705.
                     If SetPress < 285 Then
                         If TotBackPress > 285 Then
                             mErrorMessage = My.Resources.BPHigh
@@ -945,7 +946,7 @@ Partial Public Class OrificeSelection
                             GoTo SelectionFailed
                         End If
                         GoTo Orifice_L_4
-                    ElseIf SetPress >= 2220 And SetPress < 3705 Then
+                    ElseIf SetPress >= 2220 And SetPress <= 3705 Then
                         If TotBackPress > 740 Then
                             mErrorMessage = My.Resources.BPHigh
                             GoTo SelectionFailed
