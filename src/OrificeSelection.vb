@@ -114,9 +114,9 @@ Partial Public Class OrificeSelection
             Return False
         End If
 
-        Dim SpecIndex As Short
+        Dim SpecIndex As Short = -1
         ' Areas are compared with exact Double equality, and the last matching entry wins. If
-        ' nothing matches, SpecIndex stays 0 and the first entry is used. A non-numeric
+        ' nothing matches, the selection fails and ErrorMessage is set. A non-numeric
         ' SelectOrifice makes CDbl throw.
         For KK = 0 To mOrificeSpecArray.Count - 1
             If mOrificeSpecArray(KK).Area = CDbl(SelectOrifice) Then
@@ -124,7 +124,12 @@ Partial Public Class OrificeSelection
             End If
         Next
 
-        ' An empty list throws here, since index 0 is read unconditionally.
+        If SpecIndex < 0 Then
+            mErrorMessage = My.Resources.OrificeNotFound
+            Return False
+        End If
+
+        ' SpecIndex refers to a matched entry here.
         Dim SelectedSpec = mOrificeSpecArray(SpecIndex)
 
         ' Positions 0–2, 17 and above, and user entries take flange data straight from the

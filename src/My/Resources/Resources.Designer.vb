@@ -316,6 +316,12 @@ Namespace My.Resources
             End Get
         End Property
 
+        Friend ReadOnly Property OrificeNotFound() As String
+            Get
+                Return ResourceManager.GetString("OrificeNotFound", resourceCulture)
+            End Get
+        End Property
+
         Friend ReadOnly Property OtherBadOmega() As String
             Get
                 Return ResourceManager.GetString("OtherBadOmega", resourceCulture)
