@@ -321,7 +321,7 @@ Public Class RootFinder
                             End If
 
                             DYDXC = Abs(DYDXB - DYDXA)
-                            DYDME = Abs(DYDXA + (Abs(DYDXB)))
+                            DYDME = Abs(DYDXA) + Abs(DYDXB)
                             ' Slopes of opposite sign mean Y turned around among these points.
                             ' CNT3 = 1 disables the weighted step below and allows the minimum
                             ' test.
