@@ -94,7 +94,7 @@ Partial Public Class OrificeSelection
                             End If
                         End If
                         '***
-                    ElseIf SetPress >= 740 And SetPress < 1100 Then  ' !***1 Changed to 150# 5/4/15
+                    ElseIf SetPress >= 740 And SetPress <= 1100 Then  ' !***1 Changed to 150# 5/4/15
                         'For SetPressure < 600# then
                         '   for Conventional use 600/6 x 150/4 - CS
                         '   max outlet weld end body rating = 285 psi @100F
@@ -118,10 +118,9 @@ Partial Public Class OrificeSelection
 
                         '***
                     Else
-                        ' Reached when the set pressure is 1100 or more in this cold carbon steel
-                        ' band, or when it is NaN. The upper bound here is strict, so exactly 1100
-                        ' is rejected at -20 to 100. The 100 to 450 band below uses <= 1100 and
-                        ' accepts the same value with a 600 inlet.
+                        ' Reached when the set pressure is above 1100 in this cold carbon steel
+                        ' band, or when it is NaN. Like the 100 to 450 band below, this band
+                        ' accepts exactly 1100 with a 600 inlet.
                         mErrorMessage = My.Resources.ResourceManager.GetString("SetPTooHigh")
                     End If
                 ElseIf DesTemp > 100 And DesTemp <= 450 Then
@@ -1161,11 +1160,11 @@ Partial Public Class OrificeSelection
                             mErrorMessage = My.Resources.ResourceManager.GetString("BPHigh")
                         End If
 
-                    ElseIf SetPress >= 2220 And SetPress < 3705 Then
+                    ElseIf SetPress >= 2220 And SetPress <= 3705 Then
                         'For SetPressure < 1500# then
                         '   use 1500 x 300
                         If TotBackPress <= 740 Then ' !***1 Changed to 150# 5/4/15
-                            ' A set pressure of 3705 or more, or NaN, is not caught by this band
+                            ' A set pressure above 3705, or NaN, is not caught by this band
                             ' and falls to SetPTooHigh. 1500 is the highest inlet rating this
                             ' method can return.
                             mValveInSize = "4" : mValveInRating = "1500" : mValveOutSize = "6" : mValveOutRating = "300"
@@ -1176,7 +1175,7 @@ Partial Public Class OrificeSelection
                         End If
 
                     Else
-                        ' Reached for set pressures of 3705 or more in the pilot carbon steel cold
+                        ' Reached for set pressures above 3705 in the pilot carbon steel cold
                         ' band, or NaN.
                         mErrorMessage = My.Resources.ResourceManager.GetString("SetPTooHigh")
                     End If

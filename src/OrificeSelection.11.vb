@@ -29,9 +29,8 @@ Partial Public Class OrificeSelection
                     ' BPHigh, for every material.
                     If DesTemp >= -20 And DesTemp <= 100 Then
                         ' In this temperature range the set-pressure bands use strict upper
-                        ' limits. Exactly 285 moves to the second band, and exactly 1000 is
-                        ' rejected with SetPTooHigh. The carbon steel ranges above 100 accept
-                        ' 1000.
+                        ' limits below the top. Exactly 285 moves to the second band. The top
+                        ' band, like the carbon steel ranges above 100, accepts 1000.
                         If SetPress < 285 Then
                             If ValveType = "Conventional" Then
                                 ' For carbon steel, the Conventional back-pressure limit is 285 in
@@ -68,7 +67,7 @@ Partial Public Class OrificeSelection
                                 End If
                             Else : GoTo ValveUnrec
                             End If
-                        ElseIf SetPress >= 740 And SetPress < 1000 Then
+                        ElseIf SetPress >= 740 And SetPress <= 1000 Then
                             If ValveType = "Conventional" Then
                                 If TotBackPress <= 285 Then
                                     GoTo ValveOK3
@@ -740,7 +739,7 @@ Partial Public Class OrificeSelection
                             Else : mErrorMessage = My.Resources.Resources.ResourceManager.GetString("BPHigh")
                                 GoTo ValveNotOK
                             End If
-                        ElseIf SetPress >= 2220 And SetPress < 3705 Then
+                        ElseIf SetPress >= 2220 And SetPress <= 3705 Then
                             If TotBackPress <= 740 Then
                                 GoTo ValveOK6
                             Else : mErrorMessage = My.Resources.Resources.ResourceManager.GetString("BPHigh")

@@ -30,7 +30,7 @@ Partial Public Class OrificeSelection
                 ' because every comparison with NaN is False.
                 If DesTemp >= -20 And DesTemp <= 450 Then
                     ' In this temperature band the set pressure bands include their lower
-                    ' edge. 165 goes to class 300, 300 goes to class 600, and 600 or more is
+                    ' edge. 165 goes to class 300, 300 goes to class 600, and above 600 is
                     ' too high. Most other bands include their upper edge instead, so boundary
                     ' values fall differently from one table to the next. Nothing bounds the
                     ' set pressure from below, so zero or negative values take class 150.
@@ -118,8 +118,8 @@ Partial Public Class OrificeSelection
                                 Return False
                             End If
                         End If
-                    ElseIf SetPress >= 300 And SetPress < 600 Then
-                        ' This band covers 300 up to but not including 600 and gives a class
+                    ElseIf SetPress >= 300 And SetPress <= 600 Then
+                        ' This band covers 300 up to and including 600 and gives a class
                         ' 600 inlet. The outlet stays at class 150 throughout the Conventional
                         ' and Balanced-Bellow tables.
                         If ValveType = "Conventional" Then
@@ -154,7 +154,7 @@ Partial Public Class OrificeSelection
                             End If
                         End If
                     Else
-                        ' Reached for a set pressure of 600 or more. It is also reached for
+                        ' Reached for a set pressure above 600. It is also reached for
                         ' NaN, which fails all three band tests.
                         mErrorMessage = (My.Resources.ResourceManager.GetString("SetPTooHigh"))
                         mValveInSize = ""
@@ -1064,7 +1064,7 @@ Partial Public Class OrificeSelection
                 If DesTemp >= -20 And DesTemp <= 100 Then
                     ' These bands include their lower edge, like carbon steel at low
                     ' temperature above. 285 goes to class 300, 740 to class 600, and 1330 to
-                    ' the top band; 1480 or more is too high. Zero or negative set pressures
+                    ' the top band; above 1480 is too high. Zero or negative set pressures
                     ' take class 150.
                     If SetPress < 285 Then
                         If TotBackPress <= 285 Then
@@ -1115,7 +1115,7 @@ Partial Public Class OrificeSelection
                             mValveOutRating = ""
                             Return False
                         End If
-                    ElseIf SetPress >= 1330 And SetPress < 1480 Then
+                    ElseIf SetPress >= 1330 And SetPress <= 1480 Then
                         ' In the top band the outlet is always class 300 and the back pressure
                         ' may reach 740. A class 150 outlet is never chosen here, even for low
                         ' back pressure. Example: set pressure 1400 with back pressure 100

@@ -120,7 +120,7 @@ Partial Public Class OrificeSelection
                                 GoTo D8
                             End If
                         End If
-                    ElseIf SetPress >= 3705 And SetPress < 6000 Then
+                    ElseIf SetPress >= 3705 And SetPress <= 6000 Then
                         If ValveType = "Conventional" Then
                             ' Only the D6 band raises the Conventional limit again, to 740.
                             ' Balanced-Bellow stays at 500.
@@ -141,7 +141,7 @@ Partial Public Class OrificeSelection
                             End If
                         End If
                     Else
-                        ' This is reached when SetPress is 6000 or more, or NaN, because every
+                        ' This is reached when SetPress is above 6000, or NaN, because every
                         ' comparison with NaN is False.
                         mErrorMessage = My.Resources.SetPHigh
                         GoTo D8
@@ -679,7 +679,7 @@ Partial Public Class OrificeSelection
                         End If
                     ElseIf SetPress > 3600 And SetPress <= 6000 Then
                         ' The top band for Stainless Steel in this range ends at 6000 inclusive,
-                        ' whereas Carbon Steel excludes 6000.
+                        ' as Carbon Steel does.
                         If ValveType = "Conventional" Then
                             If TotBackPress <= 720 Then
                                 '2x3-TK-39-2x3-LPTK-39-B-C-Cdmin=.97
@@ -1402,7 +1402,7 @@ Partial Public Class OrificeSelection
                             mErrorMessage = My.Resources.BPHigh
                             GoTo D8
                         End If
-                    ElseIf SetPress >= 3705 And SetPress < 6170 Then
+                    ElseIf SetPress >= 3705 And SetPress <= 6170 Then
                         ' D7 is reached only from pilot-operated branches. It has the same inlet
                         ' as D6 but a 2 outlet instead of a 3 outlet.
                         If TotBackPress <= 740 Then

@@ -247,9 +247,9 @@ Partial Public Class OrificeSelection
 
                         End If
 
-                    ElseIf SetPress >= 3705 And SetPress < 6000 Then
+                    ElseIf SetPress >= 3705 And SetPress <= 6000 Then
 
-                        ' 3705 up to just under 6000 maps to N. Only Conventional has its back
+                        ' 3705 up to 6000 maps to N. Only Conventional has its back
                         ' pressure limit raised, to 740. Balanced-Bellow stays at 500.
                         If ValveType = "Conventional" Then
 
@@ -286,8 +286,8 @@ Partial Public Class OrificeSelection
 
                     Else
 
-                        ' Reached when set pressure is 6000 or above, or NaN. In this band 6000
-                        ' itself is rejected. The stainless cold band accepts exactly 6000.
+                        ' Reached when set pressure is above 6000, or NaN. Like the stainless cold
+                        ' band, this band accepts exactly 6000.
                         mErrorMessage = My.Resources.ResourceManager.GetString("SetPTooHigh")
 
                         GoTo L4
@@ -1386,8 +1386,7 @@ Partial Public Class OrificeSelection
                     Else
 
                         ' Reached only above 6000, because this band's upper test is "<= 6000". A
-                        ' set pressure of exactly 6000 is sized as N here but rejected for cold
-                        ' carbon steel.
+                        ' set pressure of exactly 6000 is sized as N here, as for cold carbon steel.
                         mErrorMessage = My.Resources.ResourceManager.GetString("SetPTooHigh")
 
                         GoTo L4
@@ -2765,9 +2764,9 @@ Partial Public Class OrificeSelection
 
                         End If
 
-                    ElseIf SetPress >= 3705 And SetPress < 6170 Then
+                    ElseIf SetPress >= 3705 And SetPress <= 6170 Then
 
-                        ' The top band reaches to just under 6170, higher than the Conventional
+                        ' The top band reaches to 6170, higher than the Conventional
                         ' 6000 limit. Example: set pressure 4000 with back pressure 700 goes to P,
                         ' giving a 1.5 inlet at 2500 and a 2 outlet at 300.
                         If TotBackPress <= 740 Then
@@ -2783,7 +2782,7 @@ Partial Public Class OrificeSelection
 
                     Else
 
-                        ' Set pressure of 6170 or more, or NaN.
+                        ' Set pressure above 6170, or NaN.
                         mErrorMessage = My.Resources.ResourceManager.GetString("SetPTooHigh")
 
                         GoTo L4

@@ -145,9 +145,9 @@ Partial Public Class OrificeSelection
                                 GoTo L10
                             End If
                         End If
-                    ElseIf SetPress >= 3705 And SetPress < 6000 Then
-                        ' Set pressure from 3705 up to but not including 6000 selects L8, the 2500
-                        ' inlet. A set pressure of 6000 or more falls to SetPTooHigh.
+                    ElseIf SetPress >= 3705 And SetPress <= 6000 Then
+                        ' Set pressure from 3705 up to and including 6000 selects L8, the 2500
+                        ' inlet. A set pressure above 6000 falls to SetPTooHigh.
                         If ValveType = "Conventional" Then
                             If TotBackPress <= 740 Then
                                 GoTo L8
@@ -1299,7 +1299,7 @@ Partial Public Class OrificeSelection
                 ' 1500, 2500) with a 2 inch outlet instead of a 3 inch one.
                 If (DesTemp >= -20 And DesTemp <= 100) Then
                     ' The edges here are strict-below, as in the conventional Carbon Steel band,
-                    ' so a set pressure of exactly 285 gives L2. The top band runs to just under
+                    ' so a set pressure of exactly 285 gives L2. The top band runs up to
                     ' 6170, beyond the 6000 limit used for Conventional and Balanced-Bellow.
                     If SetPress < 285 Then
                         If TotBackPress <= 285 Then
@@ -1336,7 +1336,7 @@ Partial Public Class OrificeSelection
                             mErrorMessage = My.Resources.ResourceManager.GetString("BPHigh")
                             GoTo L10
                         End If
-                    ElseIf SetPress >= 3705 And SetPress < 6170 Then
+                    ElseIf SetPress >= 3705 And SetPress <= 6170 Then
                         If TotBackPress <= 740 Then
                             GoTo L9
                         Else

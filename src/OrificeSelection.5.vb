@@ -145,7 +145,7 @@ Partial Public Class OrificeSelection
                         Else : GoTo unrec
                         End If
 #End Region
-                    ElseIf SetPress >= 3705 And SetPress < 3710 Then
+                    ElseIf SetPress >= 3705 And SetPress <= 3710 Then
 #Region ""
                         If ValveType = "Conventional" Then
                             If TotBackPress <= 740 Then
@@ -166,7 +166,7 @@ Partial Public Class OrificeSelection
 #End Region
                     Else
                         ' A set pressure at or above the top of the last band returns SetPTooHigh.
-                        ' In this cold carbon steel table that happens from 3710 upward.
+                        ' In this cold carbon steel table that happens above 3710.
                         mErrorMessage = My.Resources.SetPTooHigh
                         GoTo line13
                     End If
@@ -1454,7 +1454,7 @@ Partial Public Class OrificeSelection
             If ValveMaterial = "Carbon Steel" Then
                 If DesTemp >= -20 And DesTemp <= 100 Then
                     ' Same half-open bands as the cold carbon steel table for the other valve
-                    ' types, but the top band reaches below 6170. A set pressure of 5000 gets
+                    ' types, but the top band reaches 6170. A set pressure of 5000 gets
                     ' line11 here but SetPTooHigh for a Conventional valve.
                     If SetPress < 285 Then
 #Region ""
@@ -1501,7 +1501,7 @@ Partial Public Class OrificeSelection
                             GoTo line13
                         End If
 #End Region
-                    ElseIf SetPress >= 3705 And SetPress < 6170 Then
+                    ElseIf SetPress >= 3705 And SetPress <= 6170 Then
 #Region ""
                         If TotBackPress <= 740 Then
                             GoTo line11

@@ -211,7 +211,7 @@ Partial Public Class OrificeSelection
 
                         End If
 
-                    ElseIf (SetPress >= 2220 And SetPress < 2750) Then
+                    ElseIf (SetPress >= 2220 And SetPress <= 2750) Then
 
                         ' 2220 <= SetPress < 2750 gives 2" 1500# with a 300# outlet. Both
                         ' back-pressure limits step up here, to 740 for conventional and 415 for
@@ -251,7 +251,7 @@ Partial Public Class OrificeSelection
 
                     Else
 
-                        ' Reached for SetPress at or above 2750, and for a NaN set pressure. No H
+                        ' Reached for SetPress above 2750, and for a NaN set pressure. No H
                         ' valve in this group covers that pressure at this temperature.
                         mErrorMessage = My.Resources.Resources.SetPTooHigh
                         GoTo NoValveError
@@ -449,8 +449,7 @@ Partial Public Class OrificeSelection
                     ElseIf (SetPress > 1845 And SetPress <= 2750) Then
 
                         ' 1845 < SetPress <= 2750 gives 2" 1500# with a 300# outlet. The top of
-                        ' 2750 matches the cold band, although the cold band excludes 2750 and
-                        ' this one includes it.
+                        ' 2750 matches the cold band, and both include it.
                         If (ValveType = "Conventional") Then
                             If (TotBackPress <= 740) Then
                                 mValveInSize = "2"
@@ -2462,7 +2461,7 @@ Partial Public Class OrificeSelection
 
                         End If
 
-                    ElseIf (SetPress >= 3705 And SetPress < 6170) Then
+                    ElseIf (SetPress >= 3705 And SetPress <= 6170) Then
 
                         ' 3705 <= SetPress < 6170 gives 2" 2500#, the highest class in this
                         ' function, with a 300# outlet.
@@ -2482,7 +2481,7 @@ Partial Public Class OrificeSelection
 
                     Else
 
-                        ' Reached when SetPress is 6170 or above, or NaN, for cold carbon steel.
+                        ' Reached when SetPress is above 6170, or NaN, for cold carbon steel.
                         mErrorMessage = My.Resources.Resources.SetPTooHigh
                         GoTo NoValveError
 

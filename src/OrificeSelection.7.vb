@@ -149,7 +149,7 @@ Partial Public Class OrificeSelection
                             mErrorMessage = My.Resources.ResourceManager.GetString("Unrec")
                             Orifice_J = False
                         End If
-                    ElseIf SetPress >= 2220 And SetPress < 2700 Then
+                    ElseIf SetPress >= 2220 And SetPress <= 2700 Then
                         If ValveType = "Conventional" Then
                             If TotBackPress <= 600 Then
                                 mValveInSize = "3"
@@ -1703,7 +1703,7 @@ Partial Public Class OrificeSelection
                             mErrorMessage = My.Resources.ResourceManager.GetString("BPHigh")
                             Orifice_J = False
                         End If
-                    ElseIf SetPress >= 2220 And SetPress < 3705 Then
+                    ElseIf SetPress >= 2220 And SetPress <= 3705 Then
                         If TotBackPress <= 740 Then
                             mValveInSize = "3"
                             mValveInRating = "1500"

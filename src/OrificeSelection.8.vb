@@ -23,9 +23,10 @@ Partial Public Class OrificeSelection
                 If DesTemp >= -20 And DesTemp <= 100 Then
                     'Set pressures 0 - 285
                     If SetPress < 285 Then
-                        ' In this carbon steel band the set pressure tests use < for the top and
-                        ' >= for the bottom, so a value exactly on a limit moves up. 285 gives
-                        ' Size2, 740 gives Size3, and 3705 reports SetPTooHigh. The pilot operated
+                        ' In this carbon steel band the set pressure tests use < for the top of
+                        ' every band but the last and >= for the bottom, so a value exactly on an
+                        ' inner limit moves up. 285 gives
+                        ' Size2, 740 gives Size3, and 3705 still gives Size6. The pilot operated
                         ' carbon steel band at the same temperatures does the same, while every
                         ' other band uses <= and >, which keeps an exact limit in the lower band.
                         ' There is no lower limit, so zero or a negative set pressure also takes
@@ -119,7 +120,7 @@ Partial Public Class OrificeSelection
                             GoTo UnRecCombo
                         End If
                         'Set pressures 2220 - 3705
-                    ElseIf SetPress >= 2220 And SetPress < 3705 Then
+                    ElseIf SetPress >= 2220 And SetPress <= 3705 Then
                         If ValveType = "Conventional" Then
                             ' The 600 limit applies to conventional valves only; a balanced-bellow
                             ' valve in this band still stops at 200.
@@ -1343,8 +1344,8 @@ Partial Public Class OrificeSelection
                             GoTo ExitWithError
                         End If
                         'Set pressures 2220 - 3705
-                    ElseIf SetPress >= 2220 And SetPress < 3705 Then
-                        ' Set pressures at or above 3705 are outside this table, as in the
+                    ElseIf SetPress >= 2220 And SetPress <= 3705 Then
+                        ' Set pressures above 3705 are outside this table, as in the
                         ' conventional case. Size7 gives the same ratings as Size6 but with a 4
                         ' outlet.
                         If TotBackPress <= 740 Then
