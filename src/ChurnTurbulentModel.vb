@@ -8,7 +8,7 @@ Friend Class ChurnTurbulentModel
         ' g in m/s² and densities in kg/m³.
         Dim surfTen_N_m = liquidSurfaceTension_dyn_cm * 0.001
         ' Same form as BubblyModel, with coefficient 1.53 in place of 1.18.
-        Return 1.53 * (surfTen_N_m * 9.80665 * (liquidDensity_kg_mg3 - vaporDensity_kg_m3)) ^ 0.25 / Math.Sqrt(liquidDensity_kg_mg3)
+        Return 1.53 * (surfTen_N_m * g * (liquidDensity_kg_mg3 - vaporDensity_kg_m3)) ^ 0.25 / Math.Sqrt(liquidDensity_kg_mg3)
     End Function
 
     Public Function OnsetVoidFractionForEntrainment(ByVal vaporDensity_kg_m3 As Double, ByVal liquidDensity_kg_m3 As Double, ByVal vesselHeight_m As Double, ByVal vesselCrossArea_m2 As Double, ByVal dimensionlessSuperficialVelocity As Double) As Double _

@@ -41,11 +41,11 @@ Public Class FireScenario
 
 	Private Shared Function U_inf(vaporDensity_kg_m3 As Double, liquidDensity_kg_mg3 As Double, liquidSurfaceTension_dyn_cm As Double, regimeConstant As Double) As Double
 		''Ref.[2]: Eq (2.25) - Bubble Rise Velocity
-		Dim liquidSurfaceTension_N_m As Double = liquidSurfaceTension_dyn_cm * 0.001
+		Dim liquidSurfaceTension_N_m As Double = liquidSurfaceTension_dyn_cm * dyncm_to_Nm
 		' For example, σ = 0.02 N/m, ρl = 800 and ρv = 10 give (154.9)^0.25 / 28.28 = 0.1247,
 		' which is 0.191 m/s churn-turbulent or 0.147 m/s bubbly. If ρv exceeds ρl, the
 		' negative base makes Pow return NaN.
-		Return regimeConstant * Pow(liquidSurfaceTension_N_m * 9.80665 * (liquidDensity_kg_mg3 - vaporDensity_kg_m3), 0.25) / Sqrt(liquidDensity_kg_mg3)
+		Return regimeConstant * Pow(liquidSurfaceTension_N_m * g * (liquidDensity_kg_mg3 - vaporDensity_kg_m3), 0.25) / Sqrt(liquidDensity_kg_mg3)
 	End Function
 
 	Friend Shared Function _CalculateTwoPhaseVaporFraction(surfaceVoidFraction As Double, vaporDensity_kg_m3 As Double, liquidDensity_kg_m3 As Double) As Double
@@ -469,7 +469,7 @@ Public Class FireScenario
 		End If
 
 		''Then convert to SI
-		Dim heatInput As Double = heatInput_USC * 1.055056
+		Dim heatInput As Double = heatInput_USC * BTU_to_kJ
 
 		' heatInput is in kJ/h, so with latent heat in kJ/kg this quotient is in kg/h, which
 		' matches the vaporRate_kg_h argument it is passed to. For example, 1,055,056 kJ/h /
@@ -588,11 +588,10 @@ Public Class FireScenario
 			Round(100 * ((fullOpenPressure_kPa - atmPressure_kPa) / _
 							  (setPressure_kPa - atmPressure_kPa) - 1), 6)
 		Dim steps As New List(Of Mixed_Relief.DirectIntegrationStep)
-		' 2.20462 converts kg to lb, and 0.1450377 converts kPa to psi.
 		If (Mixed_Relief.CalculateOrificeSize_4(requiredArea_in2, orificeSelectionSuccess, orificeSizeResult, steps, _
-												requiredRelief_kgh * 2.20462, Double.NaN, requiredReliefVaporFraction, _
+												requiredRelief_kgh * kg_to_lb, Double.NaN, requiredReliefVaporFraction, _
 												valveType, Kb, Kc, Kd, Kv, isCalculatedKb, _
-												setPressure_kPa * 0.1450377, calculatedBackPressure_psig, totalBackpressure_psia, fullOpenPressure_kPa * 0.1450377, _
+												setPressure_kPa * kpa_to_psi, calculatedBackPressure_psig, totalBackpressure_psia, fullOpenPressure_kPa * kpa_to_psi, _
 												fluid, True, True, errMsg) = CalculationStatusEnum.CalculationError) Then
 			Return CalculationStatusEnum.CalculationError
 		Else

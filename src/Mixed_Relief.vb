@@ -561,8 +561,8 @@ Public Class Mixed_Relief
         '   it generally yields a density higher than what is actually corrext.
 
         Pressure_Calc(0) = UpstrPress
-        Pressure_Calc_psf(0) = Pressure_Calc(0) * 4633.062992125984
-        Temp_Calc = RelievingTemp - 459.67
+        Pressure_Calc_psf(0) = Pressure_Calc(0) * psi_to_lbmfts2
+        Temp_Calc = RelievingTemp + r_to_f_offset
 
         Dim Isentropicvar As Double
 
@@ -637,10 +637,10 @@ Public Class Mixed_Relief
 
             mvr = pppFluid.VaporMassFraction()
             ' kg/m^3 to lb/ft^3.
-            Density(StepCounter) = pppFluid.OverallDensity * 0.062428
+            Density(StepCounter) = pppFluid.OverallDensity * kgm3_to_lbft3
 
             If StepCounter > 0 Then
-                Pressure_Calc_psf(StepCounter) = Pressure_Calc(StepCounter) * 4633.062992125984 '(Pressure in psfa times gc)
+                Pressure_Calc_psf(StepCounter) = Pressure_Calc(StepCounter) * psi_to_lbmfts2 '(Pressure in psfa times gc)
                 ' The mean density is (rho1 + rho2) / 2, hence the factor 2. Pressure falls, so
                 ' each term and the sum are negative and -2 x sum is positive.
                 Q_v_x(StepCounter) = (Pressure_Calc_psf(StepCounter) -

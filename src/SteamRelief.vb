@@ -171,7 +171,7 @@ Public Class SteamRelief
     Public Shared Function CalculateKsh9thEd(ByVal RelievingTemp As Double, ByVal SetPress As Double) As Double
         'Ksh is ALWAYS referred to a 10% overpressure. depends on temp of air atmosphere and Set pressure.
         'Rankine temperature --> Fahrenheit
-        RelievingTemp = RelievingTemp - 459.67
+        RelievingTemp = RelievingTemp + r_to_f_offset
 
         ' RelievingTemp is now in F. SetPress is gauge, as passed by CalculateOrificeSize.
         Dim vt() As Double, vP() As Double, m(,) As Double
@@ -216,7 +216,7 @@ Public Class SteamRelief
 
         ' This converts Rankine to F, then clamps to the 10th edition table ends, 400 to 1200 F
         ' and 50 to 3200 psia, so the interpolation does not throw.
-        T_F = RelievingTemp_R - 459.67
+        T_F = RelievingTemp_R + r_to_f_offset
 
         Dim dataT(), dataP(), dataKsh(,) As Double
 

@@ -146,7 +146,7 @@ Public Class ValveFailureScenario
 
         ' SpecGravity_Rel is multiplied back in after being divided under the root. This leaves
         ' the result proportional to CV_100*sqrt(dP*SpecGravity_Rel).
-        CalcFlow = CalcFlow * 0.227 * SpecGravity_Rel * 1000 * 2.20462
+        CalcFlow = CalcFlow * 0.227 * SpecGravity_Rel * 1000 * kg_to_lb
 
         Return CalcFlow - FlowToProc
     End Function
