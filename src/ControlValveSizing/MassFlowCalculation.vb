@@ -49,13 +49,13 @@ Friend Class RigorousMassFlowCalculation
             StatusesMessages.Add(My.Resources.CVFmFailed, CalculationStatusEnum.CalculationError)
         End If
 
-        Dim vapMassFlow_others As Double = liqMassFlow / Cv
-        Dim liqMassFlow_others As Double = vapMassFlow / Cv
-        Dim MassFlowPerPipeArea_G As Double = liqMassFlow_others * (1.0 - vapMassFrac) + vapMassFlow_others * vapMassFrac
+        Dim liqMassFlowPerCv As Double = liqMassFlow / Cv
+        Dim vapMassFlowPerCv As Double = vapMassFlow / Cv
+        Dim MassFlowPerPipeArea_G As Double = vapMassFlowPerCv * (1.0 - vapMassFrac) + liqMassFlowPerCv * vapMassFrac
 
         ' Fm is zero at both table ends, so this returns 0 for those ends and for a zero G.
         If Not zero(MassFlowPerPipeArea_G * MassFlowPerPipeArea_G * Fm) Then
-            Return (liqMassFlow_others * vapMassFlow_others * Cv) / (MassFlowPerPipeArea_G * (1 + Fm))
+            Return (vapMassFlowPerCv * liqMassFlowPerCv * Cv) / (MassFlowPerPipeArea_G * (1 + Fm))
         Else : Return 0
         End If
     End Function
