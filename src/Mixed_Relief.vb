@@ -199,9 +199,10 @@ Public Class Mixed_Relief
             End If
             'Protect from square roots of negative numbers.
             Dim partialResult As Double = 1 - ((1 / Eta_s) * ((2 * Omega_s - 1) / (2 * Omega_s)))
-            ' A negative value here would make the square root NaN. Falling back to Eta_lower
+            ' A negative value here would make the square root NaN, and at Omega_s 0 or 0.5
+            ' Eq. 27 is 0/0. Falling back to Eta_lower, which is its limit at those two values,
             ' keeps the result finite.
-            If partialResult <= 0 Then
+            If partialResult <= 0 Or Omega_s = 0 Or Omega_s = 0.5 Then
                 Eta_c = Eta_lower
             Else
                 'Under these conditions, Eq. 27 can be used to calculate Eta_c even for high numbers of Omega_s.
@@ -450,7 +451,7 @@ Public Class Mixed_Relief
             If stopValue > 100000 Then  'If you can't calculate the answer, quit out.
                 returnMsg = My.Resources.ResourceManager.GetString("TooManyEtaC")
                 calcStatus = CalculationStatusEnum.CalculationWarning
-                Return calcStatus
+                Return iniCritP
             End If
 
             'Compare the function value to zero.  If less than zero, it puts us out of the solution monotonic.

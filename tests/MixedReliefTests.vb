@@ -41,19 +41,25 @@ Public Class MixedReliefTests
     ' Subcooled inlet, gravity 0.8 (ρ = 49.94 lb/ft³), Omega_s 2 so η_st = 2ω/(1 + 2ω) = 0.8; P0 124.7 psia. Saturation at
     ' 50 psia is below η_st·P0, so the liquid flashes at the throat and, above the 14.7 psia back pressure, chokes at Ps:
     ' G = 96.3·√(ρ·(P0 − Ps)) = 5882 lb/(s·ft²), A = 0.3208·W/7.995/(Kd·G) = 1.0495 in² for 100000 lb/h at Kd 0.65.
-    ' A saturation pressure above P0 is refused.
+    ' A liquid that does not expand by 0.9 Ps (ρ9 = ρ, Omega_s 0) has η_c 0 and flows as liquid to the back pressure:
+    ' G = 96.3·√(ρ·(P0 − Pb)). A saturation pressure above P0 is refused.
     <Fact>
     Public Sub SubcooledInletFlashingAtTheThroat()
         Dim area, flux, criticPress, upstream, omegaS, eta As Double, critical As Boolean, kb = 1.0, msg As String = Nothing
-        Dim size = Function(saturationPress As Double) Mixed_Relief.CalculateOrificeSize_2(area, flux, criticPress, upstream, omegaS, eta, critical, 100000, 560,
-            ValveTypeEnum.Conventional, kb, 1, 0.65, False, 114.7, 10, 14.7, 14.7, 15, 0.8, 2, 0, 0, 0, saturationPress, 0, 0.8 * 62.428 / (1 + 2 / 9), msg)
-        Dim status = size(50)
+        Dim size = Function(saturationPress As Double, rhoL9 As Double) Mixed_Relief.CalculateOrificeSize_2(area, flux, criticPress, upstream, omegaS, eta, critical,
+            100000, 560, ValveTypeEnum.Conventional, kb, 1, 0.65, False, 114.7, 10, 14.7, 14.7, 15, 0.8, 2, 0, 0, 0, saturationPress, 0, rhoL9, msg)
+        Dim status = size(50, 0.8 * 62.428 / (1 + 2 / 9))
         Assert.Equal(CalculationStatusEnum.CalculationOK, status)
         Assert.True(critical)
         Assert.Equal(5881.95, flux, 0.01)
         Assert.Equal(1.0495, area, 0.0001)
 
-        status = size(130)
+        status = size(50, 0.8 * 62.428)
+        Assert.Equal(CalculationStatusEnum.CalculationOK, status)
+        Assert.False(critical)
+        Assert.Equal(96.3 * Math.Sqrt(0.8 * 62.428 * 110), flux, 1.0)
+
+        status = size(130, 0.8 * 62.428 / (1 + 2 / 9))
         Assert.Equal(CalculationStatusEnum.CalculationError, status)
         Assert.Equal("The saturation pressure is above the relieving pressure.", msg)
     End Sub
