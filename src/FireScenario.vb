@@ -488,12 +488,14 @@ Public Class FireScenario
 
 		' The level from the liquid-only isochoric state is used here, not the caller's
 		' vesselLiquidLevel_m.
-		CalculateDisengagement( _
+		If CalculateDisengagement( _
 			releivingFlowRegimeSuperficialVelocity_m_s, releivingFlowRegimeBubbleRiseVelocity_m_s, _
 			relievingFlowOnsetLiquidLevelForSwell, relievingFlowOnsetLiquidLevelForEntrainement, relievingFlowOnsetLiquidLevel, relievingRegimeIsTwoPhaseFlow, _
 			relievingRegimeInitialTwoPhaseMassFraction, relievingRegimeFinalTwoPhaseMassFraction, _
 			vesselShape, vesselHeadType, vesselDiameter_m, vesselTanTan_m, liquidLevel, disengagementVaporMassRate_kg_s, vaporOnlyDensity, fluid.LiquidMassDensity, fluid.LiquidSurfaceTension, _
-			disengagementRegime, vesselFlowModelType, C0, errMsg)
+			disengagementRegime, vesselFlowModelType, C0, errMsg) = CalculationStatusEnum.CalculationError Then
+			Return CalculationStatusEnum.CalculationError
+		End If
 
 		''STEP 08 : Determine Volumes
 

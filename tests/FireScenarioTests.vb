@@ -27,6 +27,15 @@ Public Class FireScenarioTests
         Assert.Equal(CalculationStatusEnum.CalculationOK, status)
         Assert.True(area > 0 AndAlso relief > 0, $"{area} in², {relief} kg/h")
         Assert.InRange(reliefVf, 0.0, 1.0)
+
+        ' A long thin horizontal vessel (D 0.3 m, 40 m, liquid to 0.2 m) with a latent heat of 10 kJ/kg boils off so much vapour
+        ' that the onset void fraction for entrainment reaches 1: refused with that reason.
+        fluid.PVFlash(600, 0.05)
+        status = FireScenario.CalculateDisengagementTwoPhaseRequirement(area, relief, reliefVf, reliefTemp, fluid, 689.476, fullOpen, fullOpen,
+            VesselTypeEnum.Horizontal, FIREHeadTypeEnum.Ellipsoidal, 0.3, 40, 1, 0.2, 7.6, 0, True, 0.82, False, 10, False, 1, 0, 0,
+            DisengagementRegime.Bubbly, DisengagementVesselFlowModel.TotalBoiling, 1, ValveTypeEnum.Conventional, False, 1, 1, 0.85, 1, 14.7, 101.325, msg)
+        Assert.Equal(CalculationStatusEnum.CalculationError, status)
+        Assert.Equal("The vapour flow is too high: the onset void fraction for entrainment is 1 or more.", msg)
     End Sub
 
     ' Vertical vessel with a 2:1 bottom head, D 2 m, liquid 4 m above the bottom tangent, 1 m up, flames to 7.6 m: wetted
